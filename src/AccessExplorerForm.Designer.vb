@@ -42,6 +42,7 @@ Partial Public Class AccessExplorerForm
         Me.ClientSize = New System.Drawing.Size(560, 277)
         Me.Controls.Add(listView1)
         Me.Controls.Add(treeView1)
+        AddHandler treeView1.MouseDown, AddressOf treeView1_MouseDown
 
     End Sub
 End Class

@@ -35,8 +35,8 @@ Partial Class MainWindow
 		Dim topMenu As System.Windows.Forms.MenuItem = MainMenu1.MenuItems.Add("&File")
 		topMenu.MergeOrder = 10
 		
-		topMenu.MenuItems.Add("&Access Login", New System.EventHandler(AddressOf menuItem2_Click))
-		topMenu.MenuItems.Add("&SQL Login", New System.EventHandler(AddressOf menuItem3_Click))
+		Me.MenuItem2 = topMenu.MenuItems.Add("&Access Login", New System.EventHandler(AddressOf menuItem2_Click))
+		Me.MenuItem3 = topMenu.MenuItems.Add("&SQL Login", New System.EventHandler(AddressOf menuItem3_Click))
 		topMenu.MenuItems.Add("E&xit", New System.EventHandler(AddressOf menuItem4_Click))
 		topMenu = MainMenu1.MenuItems.Add("&Tools", New System.EventHandler(AddressOf MenuItem5_Click))
 		topMenu.Enabled = False

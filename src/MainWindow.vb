@@ -103,6 +103,7 @@ Public Class MainWindow
 			Else 
 				Me.frmQueryAnalyzer = New QueryForm(ConnectionStringAccess)
 				frmQueryAnalyzer.myChoice = QueryForm.DatabaseChoice.AccessDatbase
+				frmQueryAnalyzer.ConnectAccess = ConnectionStringAccess
 				frmQueryAnalyzer.MdiParent = Me
 				frmQueryAnalyzer.Show()
 			End If
