@@ -115,7 +115,6 @@ Namespace Global.System.Data.OleDb
                     Next
                     Dim mySqliteParameters As New SqliteConnectionStringBuilder()
                     mySqliteParameters.DataSource = ConnectValue(myParameters, "Data Source")
-                    mySqliteParameters.FailIfMissing = True
                     myBackend = New SqliteConnection(mySqliteParameters.ConnectionString)
                     myBackend.Open()
                     myJetFlag = True

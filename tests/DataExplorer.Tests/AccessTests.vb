@@ -45,9 +45,22 @@ Public Class AccessTests
     End Function
 
     <Fact>
-    Public Sub LoginShowsEveryCategory()
+    Public Sub LoginWithBrowsedFilesShowsEveryCategory()
         Using myWindow As New MainWindow()
-            Dim myRoot As TreeNode = Controls(Of TreeView)(OpenExplorer(myWindow)).Single().Nodes.Cast(Of TreeNode).Single()
+            myWindow.Show()
+            WhenShown(Function(myForm)
+                          If Not TypeOf myForm Is LoginDialog Then Return False
+                          Dim myBrowse() As Button = Controls(Of Button)(myForm).Where(Function(b) b.Text = "[...]").OrderBy(Function(b) b.Top).ToArray()
+                          AnswerFileDialog(myLogin(2))
+                          myBrowse(0).PerformClick()
+                          AnswerFileDialog(myLogin(3))
+                          myBrowse(1).PerformClick()
+                          Controls(Of Button)(myForm).First(Function(b) b.Text = "OK").PerformClick()
+                          Return True
+                      End Function)
+            MenuItem(myWindow.Menu, "File", "Access Login").PerformClick()
+            Dim myExplorer As Form = myWindow.MdiChildren.OfType(Of AccessExplorerForm).Single()
+            Dim myRoot As TreeNode = Controls(Of TreeView)(myExplorer).Single().Nodes.Cast(Of TreeNode).Single()
             Assert.Equal(myLogin(2), myRoot.Text)
             Assert.Equal({"Tables", "Queries", "Forms", "Reports", "Macros", "Modules"}, myRoot.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
             Assert.Equal({"customers", "invoices"}, Texts(Nodes(myRoot, "Tables")))

@@ -33,6 +33,17 @@ Module Ui
                   End Function)
     End Sub
 
+    '---- Chooses the file in the next open-file dialog, as typed into its File name box.
+    Public Sub AnswerFileDialog(ByVal myPath As String)
+        WhenShown(Function(myForm)
+                      Dim myOpen As Button = Controls(Of Button)(myForm).FirstOrDefault(Function(b) b.Text = "Open")
+                      If myOpen Is Nothing Then Return False
+                      Controls(Of ComboBox)(myForm).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = myPath
+                      myOpen.PerformClick()
+                      Return True
+                  End Function)
+    End Sub
+
     '---- Closes the next message box and hands back its text.
     Public Function AnswerMessage() As Func(Of String)
         Dim myText As String = Nothing
