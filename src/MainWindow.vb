@@ -40,6 +40,8 @@ Public Class MainWindow
 	End Sub
 	
 	Private Sub MainForm_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+		' Mono's Application.Exit raises Closing again, so the handler is unhooked to run once.
+		RemoveHandler Me.Closing, AddressOf MainForm_Closing
 		Application.Exit()
 	End Sub
 	

@@ -72,6 +72,18 @@ Public Class SqlServerTests
     End Sub
 
     <Fact>
+    Public Sub CloseMinimizesTheExplorerAndExitEndsTheProgram()
+        Using myWindow As New MainWindow()
+            Dim myExplorer As Form = OpenExplorer(myWindow)
+            myExplorer.Close()
+            Assert.Equal(FormWindowState.Minimized, myExplorer.WindowState)
+            Assert.Same(myExplorer, myWindow.MdiChildren.Single())
+            MenuItem(myWindow.Menu, "File", "Exit").PerformClick()
+            Assert.True(myWindow.IsDisposed)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub WrongPasswordOpensNothing()
         Using myWindow As New MainWindow()
             myWindow.Show()
