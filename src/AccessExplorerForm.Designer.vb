@@ -29,7 +29,7 @@ Partial Public Class AccessExplorerForm
         'listView1
         '
         Me.listView1.Location = New Point(216, 8)
-        Me.listView1.Size = New Size(636, 268)
+        Me.listView1.Size = New Size(344, 268)
         Me.listView1.ForeColor = SystemColors.WindowText
         Me.listView1.TabIndex = 1
         Me.listView1.Anchor = AnchorStyles.Right

@@ -58,6 +58,7 @@ Partial Public Class AccessExplorerForm
                 treeView1.SelectedNode = mySelectedNode
 
                 If mySelectedNode Is Nothing Then
+                    Me.treeView1.ContextMenu = Nothing
                     Exit Sub
                 End If
                 myParentNode = mySelectedNode.Parent
@@ -118,10 +119,10 @@ Partial Public Class AccessExplorerForm
         Dim i As Integer
         For Each myTable In sourceDataSet.Tables
             i = -1
-            i = myTable.TableName.IndexOf(treeView1.SelectedNode.Text.ToString(), 0)
+            i = String.CompareOrdinal(myTable.TableName, treeView1.SelectedNode.Text.ToString())
             ' if the name is identical to the treeviewitem bound to the 
             ' mousebutton   
-            If i >= 0 Then
+            If i = 0 Then
             ' Bind the properties of the table to the listview
                 listView1.Clear()
                 listView1.View = View.Details
@@ -176,12 +177,14 @@ Partial Public Class AccessExplorerForm
 
         ' SQLServer is placed in "Jet OLEDB:System database", the workgroup information file Jet
         ' uses to check the user name and password.
-        Dim myConnectString As String = _
-            "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & database & _
-            ";Jet OLEDB:System database=" & SQLServer & _
-            ";User ID =" & userName & _
-            ";Password =" & password & _
-            ";"
+        ' The builder quotes a value that holds a semicolon or a quote, so it stays one value.
+        Dim myParameters As New System.Data.Common.DbConnectionStringBuilder()
+        myParameters("Provider") = "Microsoft.Jet.OLEDB.4.0"
+        myParameters("Data Source") = database
+        myParameters("Jet OLEDB:System database") = SQLServer
+        myParameters("User ID") = userName
+        myParameters("Password") = password
+        Dim myConnectString As String = myParameters.ConnectionString
         ' The string is stored for ConnectionString even when the connection fails.
         m_sConnectString = myConnectString
         myDataBase.connectString = myConnectString
@@ -306,6 +309,8 @@ Partial Public Class AccessExplorerForm
                 myDatabaseMenuItem.Nodes.Add(myModulesTreeNode)
             End If
 
+            ' The tree and the table schemas are read, so the connection is no longer needed.
+            myDataBase.Close()
             treeView1.Nodes.Add(myDatabaseMenuItem)
         Else
             MessageBox.Show(Me, "Error in the connection Parameters, retry.")
@@ -343,7 +348,10 @@ Public Class CAccessDatabase
     Public Function Connect() As Boolean
         Try
             ' Exceptions are written to the console and swallowed, so the return value is the only
-            ' sign of failure.
+            ' sign of failure. An earlier connection is closed, and the flag set again only if
+            ' this one opens.
+            Close()
+            myConnectFlag = False
             myConnection = New OleDb.OleDbConnection(m_strConnect)
             myConnection.Open()
             myConnectFlag = True
@@ -439,14 +447,14 @@ Public Class CAccessDatabase
 
                 End If
                 myTableDataSet = myDataSet
-                myFlag = True
+                myFlag = myReturnFlag
             End If
         Catch e As Exception
             Console.WriteLine(e.ToString())
         End Try
         ' The ByRef set is always replaced, even after an exception, and then holds only the
-        ' tables filled before the failure. The result is True whenever the connection is open and
-        ' no exception occurred, even if GetTables returned False.
+        ' tables filled before the failure. The result is True when the connection is open, GetTables
+        ' returned True and no exception occurred.
         myTableDataSet = myDataSet
         Return myFlag
     End Function

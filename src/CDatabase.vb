@@ -35,6 +35,9 @@ Public Class CDatabase
     Public Function Connect() As Boolean
 
         Try
+            '----close an earlier connection; the flag is set again only if this one opens
+            Close()
+            myConnectFlag = False
             '----create/open the connection
             myConnection = New OleDb.OleDbConnection(m_strConnect)
             myConnection.Open()
@@ -45,7 +48,7 @@ Public Class CDatabase
             Console.WriteLine(ex.ToString)
         End Try
 
-        ' A failed Open only writes to the console and leaves myConnectFlag as it was. The Boolean
+        ' A failed Open only writes to the console and leaves myConnectFlag False. The Boolean
         ' result is the caller's only sign of failure.
         Connect = myConnectFlag
 
@@ -137,9 +140,9 @@ Public Class CDatabase
 
                 '----pass back the dataset
                 myTableDataSet = DT
-                ' This is also reached when the list query failed. The caller then gets True with
+                ' This is also reached when the list query failed. The caller then gets False with
                 ' an empty DataSet.
-                bSuccess = True
+                bSuccess = bRet
 
             End If
         Catch ex As Exception
@@ -230,7 +233,7 @@ Public Class CDatabase
 
                 '----pass back the dataset
                 myTableDataSet = DT
-                bSuccess = True
+                bSuccess = bRet
 
             End If
         Catch ex As Exception
@@ -319,7 +322,7 @@ Public Class CDatabase
 
                 '----pass back the dataset
                 myTableDataSet = DT
-                bSuccess = True
+                bSuccess = bRet
 
             End If
         Catch ex As Exception

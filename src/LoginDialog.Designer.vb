@@ -25,6 +25,7 @@ Partial Class LoginDialog
 	Private WithEvents label4 As System.Windows.Forms.Label
 	
 	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+		Me.components = New System.ComponentModel.Container
 		Me.txtDatabase = New System.Windows.Forms.TextBox
 		Me.cmdOK = New System.Windows.Forms.Button
 		Me.openFileDialog1 = New System.Windows.Forms.OpenFileDialog

@@ -16,7 +16,13 @@ Public Class LoginDialog
 		InitializeComponent()
 		' On Close a modal form is hidden, not disposed, so the text boxes can still be read
 		' below.
-		Me.ShowDialog(frmMain)
+		' The close box is taken as Cancel: only OK hands back the entries.
+		If Me.ShowDialog(frmMain) <> DialogResult.OK Then
+			txtName.Text = ""
+			txtPassword.Text = ""
+			txtDatabase.Text = ""
+			txtSQLServer.Text = ""
+		End If
 		userName = txtName.Text.ToString.Trim()
 		password = txtPassword.Text.ToString.Trim()
 		database = txtDatabase.Text.ToString.Trim()
@@ -35,7 +41,8 @@ Public Class LoginDialog
 		
 		' The password may be blank. User name, database and system database are required.
 		If userName.Length <> 0 And database.Length <> 0 And sqlServer.Length <> 0 Then
-			Me.Close()
+			' Closes the dialog with OK as its result.
+			Me.DialogResult = DialogResult.OK
 		Else 
 			System.Windows.Forms.MessageBox.Show(Me, "Incomplete information.", "Login Error")
 		End If

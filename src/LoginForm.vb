@@ -9,7 +9,13 @@ Partial Public Class LoginForm
 
         'Add any initialization after the InitializeComponent() call
 
-        Me.ShowDialog(frmMain)
+        ' The close box is taken as Cancel: only OK hands back the entries.
+        If Me.ShowDialog(frmMain) <> DialogResult.OK Then
+            txtName.Text = ""
+            txtPassword.Text = ""
+            txtDatabase.Text = ""
+            txtSQLServer.Text = ""
+        End If
         ' Runs only after ShowDialog returns, so the ByRef arguments receive the fields as trimmed
         ' at close.
         userName = Me.txtName.Text.ToString.Trim
@@ -49,7 +55,8 @@ Partial Public Class LoginForm
         ' stays open.
         If Not UserName.Length = 0 And Not Database.Length = 0 And Not SQLServer.Length = 0 Then
 
-            Me.Close()
+            ' Closes the dialog with OK as its result.
+            Me.DialogResult = DialogResult.OK
 
         Else
 

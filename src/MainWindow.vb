@@ -138,8 +138,10 @@ Public Class MainWindow
 				MainMenu1.MenuItems(1).Enabled = True
 				MenuItem3.Enabled = False
 				explorer.MdiParent = Me
-				explorer.WindowState = FormWindowState.Maximized
+				' Shown first, then maximized: Mono lays out the anchored list of a child maximized
+				' before it is shown as if the form were wider, so its right part is cut off.
 				explorer.Show()
+				explorer.WindowState = FormWindowState.Maximized
 				ConnectionString = explorer.ConnectionString
 			Else
 				MenuItem3.Enabled = True
@@ -165,8 +167,9 @@ Public Class MainWindow
 				MainMenu1.MenuItems(1).Enabled = True
 				MenuItem2.Enabled = False
 				explorer.MdiParent = Me
-				explorer.WindowState = FormWindowState.Maximized
+				' Shown first, then maximized, as in Login.
 				explorer.Show()
+				explorer.WindowState = FormWindowState.Maximized
 				ConnectionStringAccess = explorer.ConnectionString
 			Else
 				MenuItem2.Enabled = True

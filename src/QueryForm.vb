@@ -109,6 +109,8 @@ Public Class QueryForm
                 DisplayData(mySQLErrors)
 
             End If
+            ' Each run opens its own connection, so it is closed once the results are shown.
+            myDatabase.Close()
         End If
     End Sub
 
@@ -122,9 +124,10 @@ Public Class QueryForm
             i = TabControl1.TabCount
             Dim iClear As Integer
             ' Steps backward so removing a page does not shift the index of pages still to remove;
-            ' page 0 (TabPage1 with ListView1) is always kept for the first result.
+            ' page 0 (TabPage1 with ListView1) is always kept for the first result. Disposing a page
+            ' removes it and frees its list view.
             For iClear = i - 1 To 1 Step -1
-                TabControl1.Controls.Remove(TabControl1.Controls(iClear))
+                TabControl1.Controls(iClear).Dispose()
             Next
             ' ReDim takes the upper bound, so these arrays hold Tablecount + 1 slots and index 0
             ' through Tablecount - 1 is used.
@@ -198,7 +201,7 @@ Public Class QueryForm
         ' Like the data display, this keeps only the first tab and reuses ListView1 for a single
         ' error column.
         For iClear = Tablecount - 1 To 1 Step -1
-            TabControl1.Controls.Remove(TabControl1.Controls(iClear))
+            TabControl1.Controls(iClear).Dispose()
         Next
         ListView1.Clear()
         ListView1.View = System.Windows.Forms.View.Details

@@ -83,11 +83,23 @@ Partial Public Class frmDatabaseExplorer
                         listView1.Clear()
 
                     End If
+                Else
+                    ' Empty space selects no node, so it gets no menu either.
+                    treeView1.ContextMenu = Nothing
                 End If
             Case MouseButtons.Middle
             Case MouseButtons.None
         End Select
     End Sub
+
+    ''' <summary>
+    ''' Fill names an object's result tables after it: the first as the object, the next with 1, 2
+    ''' and so on added. A table of another object whose name only contains the text is not one.
+    ''' </summary>
+    Private Function IsResultTableOf(ByVal myTableName As String, ByVal myObjectName As String) As Boolean
+        Return myTableName.StartsWith(myObjectName, StringComparison.Ordinal) AndAlso _
+            myTableName.Substring(myObjectName.Length).All(AddressOf Char.IsDigit)
+    End Function
 
     Private Sub ShowContextMenuForTable()
         ' The one menu is shared by every node kind, so it is emptied before refilling. Otherwise
@@ -118,10 +130,10 @@ Partial Public Class frmDatabaseExplorer
         Dim MyTable As DataTable
         For Each MyTable In MyData.Tables
             Result = -1
-            ' Any result table whose name contains the node text at any position counts as a
-            ' match, so a node named "Order" also matches tables for "OrderItems". Each match
-            ' clears the list, so the last matching table in the DataSet is the one left showing.
-            Result = MyTable.TableName.IndexOf(treeView1.SelectedNode.Text.ToString(), 0)
+            ' Only the node's own result tables match, so a node named "Order" does not match the
+            ' tables for "OrderItems". Each match clears the list, so the last matching table in the
+            ' DataSet is the one left showing.
+            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text.ToString()), 0, -1)
             If Result >= 0 Then
                 ' One object yields several result tables in the DataSet, and the name of the
                 ' first column tells which kind this one is. The string must match the column name
@@ -177,7 +189,7 @@ Partial Public Class frmDatabaseExplorer
         Dim MyTable As DataTable
         For Each MyTable In MyData.Tables
             Result = -1
-            Result = MyTable.TableName.IndexOf(treeView1.SelectedNode.Text.ToString(), 0)
+            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text.ToString()), 0, -1)
             If Result >= 0 Then
                 If MyTable.Columns(0).ToString() = "Identity" Then
                     Dim collColumn As DataColumnCollection = MyTable.Columns
@@ -223,7 +235,7 @@ Partial Public Class frmDatabaseExplorer
         Dim MyTable As DataTable
         For Each MyTable In MyData.Tables
             Result = -1
-            Result = MyTable.TableName.IndexOf(treeView1.SelectedNode.Text.ToString(), 0)
+            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text.ToString()), 0, -1)
             If Result >= 0 Then
                 If MyTable.Columns(0).ToString() = "Data_located_on_filegroup" Then
                     Dim collColumn As DataColumnCollection = MyTable.Columns
@@ -267,7 +279,7 @@ Partial Public Class frmDatabaseExplorer
         Dim MyTable As DataTable
         For Each MyTable In MyData.Tables
             Result = -1
-            Result = MyTable.TableName.IndexOf(treeView1.SelectedNode.Text.ToString(), 0)
+            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text.ToString()), 0, -1)
             If Result >= 0 Then
                 If MyTable.Columns(0).ToString() = "constraint_type" Then
                     Dim collColumn As DataColumnCollection = MyTable.Columns
@@ -311,7 +323,7 @@ Partial Public Class frmDatabaseExplorer
         Dim MyTable As DataTable
         For Each MyTable In MyData.Tables
             Result = -1
-            Result = MyTable.TableName.IndexOf(treeView1.SelectedNode.Text.ToString(), 0)
+            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text.ToString()), 0, -1)
             If Result >= 0 Then
                 If MyTable.Columns(0).ToString() = "Table is referenced by foreign key" Then
                     Dim collColumn As DataColumnCollection = MyTable.Columns
@@ -356,7 +368,7 @@ Partial Public Class frmDatabaseExplorer
         Dim MyTable As DataTable
         For Each MyTable In MyData.Tables
             Result = -1
-            Result = MyTable.TableName.IndexOf(treeView1.SelectedNode.Text.ToString(), 0)
+            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text.ToString()), 0, -1)
             If Result >= 0 Then
                 If MyTable.Columns(0).ToString() = "RowGuidCol" Then
                     Dim collColumn As DataColumnCollection = MyTable.Columns
@@ -401,7 +413,7 @@ Partial Public Class frmDatabaseExplorer
         Dim MyTable As DataTable
         For Each MyTable In MyData.Tables
             Result = -1
-            Result = MyTable.TableName.IndexOf(treeView1.SelectedNode.Text.ToString(), 0)
+            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text.ToString()), 0, -1)
             If Result >= 0 Then
                 If MyTable.Columns(0).ToString() = "index_name" Then
                     Dim collColumn As DataColumnCollection = MyTable.Columns
@@ -462,9 +474,15 @@ Partial Public Class frmDatabaseExplorer
         ' OLE DB string for the SQLOLEDB provider, built from the constructor values. Persist
         ' Security Info = False keeps the password out of the connection's own string once it is
         ' open, but m_sConnectString still holds it in full.
-        Dim myConnectString As String = "Provider=SQLOLEDB.1;Persist Security Info = False;" & _
-           "Initial Catalog = " & Me.database & ";Data Source = " & Me.SQLServer & _
-           ";User ID =" & Me.userName & ";Password =" & Me.password & ";"
+        ' The builder quotes a value that holds a semicolon or a quote, so it stays one value.
+        Dim myParameters As New System.Data.Common.DbConnectionStringBuilder()
+        myParameters("Provider") = "SQLOLEDB.1"
+        myParameters("Persist Security Info") = False
+        myParameters("Initial Catalog") = Me.database
+        myParameters("Data Source") = Me.SQLServer
+        myParameters("User ID") = Me.userName
+        myParameters("Password") = Me.password
+        Dim myConnectString As String = myParameters.ConnectionString
         ' Saved before connecting, so ConnectionString returns it even when the connection fails.
         m_sConnectString = myConnectString
 
@@ -488,7 +506,7 @@ Partial Public Class frmDatabaseExplorer
                     If MyTable.Columns(0).ToString() = "Name" Then
                         Dim childNode As New TreeNode()
                         ' The node text is the DataTable name, which the popup handlers later look
-                        ' up by substring.
+                        ' up with IsResultTableOf.
                         childNode.Text = MyTable.TableName.ToString()
                         ArrayOfNodes.Add(childNode)
                     End If
@@ -545,6 +563,8 @@ Partial Public Class frmDatabaseExplorer
 
             End If
 
+            ' The data sets are filled, so the connection is no longer needed.
+            myDB.Close()
             ' Each call adds another root node and removes nothing added earlier.
             treeView1.Nodes.Add(parentNode)
         Else
@@ -567,7 +587,7 @@ Partial Public Class frmDatabaseExplorer
         Dim MyTable As DataTable
         For Each MyTable In myStoredProcData.Tables
             Result = -1
-            Result = MyTable.TableName.IndexOf(treeView1.SelectedNode.Text.ToString(), 0)
+            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text.ToString()), 0, -1)
             If Result >= 0 Then
                 If MyTable.Columns(0).ToString() = "Parameter_name" Then
                     Dim collColumn As DataColumnCollection = MyTable.Columns

@@ -68,14 +68,14 @@ Namespace Global.System.Data.OleDb
         Private myBackend As Common.DbConnection = Nothing
         Private myJetFlag As Boolean = False
 
-        '----SQL Server's SysObjects, for the database's public schema
+        '----SQL Server's SysObjects, for the database's public schema, in the order of their ids
         Private Const mySysObjectsSQL As String =
             "CREATE TEMP VIEW sysobjects AS " &
-            "SELECT c.relname::text AS name, CASE c.relkind WHEN 'v' THEN 'V' ELSE 'U' END AS type " &
+            "SELECT c.relname::text AS name, CASE c.relkind WHEN 'v' THEN 'V' ELSE 'U' END AS type, c.oid::bigint AS id " &
             "FROM pg_class c JOIN pg_namespace n ON n.oid = c.relnamespace " &
             "WHERE n.nspname = 'public' AND c.relkind IN ('r', 'p', 'v') " &
-            "UNION ALL SELECT p.proname::text, 'P' FROM pg_proc p JOIN pg_namespace n ON n.oid = p.pronamespace " &
-            "WHERE n.nspname = 'public' AND p.prokind IN ('f', 'p')"
+            "UNION ALL SELECT p.proname::text, 'P', p.oid::bigint FROM pg_proc p JOIN pg_namespace n ON n.oid = p.pronamespace " &
+            "WHERE n.nspname = 'public' AND p.prokind IN ('f', 'p') ORDER BY id"
 
         '----Jet's MSysObjects: tables are Type 1 and saved queries (views) Type 5
         Private Const myMSysObjectsSQL As String =

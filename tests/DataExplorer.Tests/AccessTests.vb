@@ -13,7 +13,7 @@ Public Class AccessTests
         IO.File.WriteAllText(myLogin(3), "")
         Dim mySQL As String =
             "CREATE TABLE customers (id INTEGER PRIMARY KEY AUTOINCREMENT, name TEXT NOT NULL); " &
-            "CREATE TABLE invoices (id INTEGER, customer_id INTEGER, total REAL); " &
+            "CREATE TABLE invoices (id INTEGER, customer_id INTEGER, total REAL); CREATE TABLE old_customers (name TEXT, moved TEXT); " &
             "CREATE VIEW big_invoices AS SELECT * FROM invoices WHERE total > 100; " &
             "CREATE VIEW [~sq_hidden] AS SELECT 1; CREATE VIEW [old0000] AS SELECT 1; " &
             "CREATE TABLE MSysObjects (Name TEXT, Type INTEGER); " &
@@ -63,7 +63,7 @@ Public Class AccessTests
             Dim myRoot As TreeNode = Controls(Of TreeView)(myExplorer).Single().Nodes.Cast(Of TreeNode).Single()
             Assert.Equal(myLogin(2), myRoot.Text)
             Assert.Equal({"Tables", "Queries", "Forms", "Reports", "Macros", "Modules"}, myRoot.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
-            Assert.Equal({"customers", "invoices"}, Texts(Nodes(myRoot, "Tables")))
+            Assert.Equal({"customers", "invoices", "old_customers"}, Texts(Nodes(myRoot, "Tables")))
             Assert.Equal({"big_invoices"}, Texts(Nodes(myRoot, "Queries")))
             Assert.Equal({"Orders Form"}, Texts(Nodes(myRoot, "Forms")))
             Assert.Equal({"Sales Report"}, Texts(Nodes(myRoot, "Reports")))
@@ -71,6 +71,8 @@ Public Class AccessTests
             Assert.Equal({"Utilities"}, Texts(Nodes(myRoot, "Modules")))
             Assert.True(MenuItem(myWindow.Menu, "Tools").Enabled)
             Assert.False(MenuItem(myWindow.Menu, "File", "Access Login").Enabled)
+            '---- the list view lies inside the explorer, beside the tree
+            Assert.InRange(Controls(Of ListView)(myExplorer).Single().Right, 0, myExplorer.ClientSize.Width)
         End Using
     End Sub
 
@@ -78,9 +80,24 @@ Public Class AccessTests
     Public Sub RightClickDetailsListsTheColumns()
         Using myWindow As New MainWindow()
             Dim myExplorer As Form = OpenExplorer(myWindow)
-            RightClick(Controls(Of TreeView)(myExplorer).Single(), "Tables", "customers", "Details")
+            Dim myTree As TreeView = Controls(Of TreeView)(myExplorer).Single()
+            '---- customers, not old_customers, whose name holds it
+            RightClick(myTree, "Tables", "customers", "Details")
             Assert.Equal({"ColumnName|AutoIncrement|DataType|AllowNull|Unique", "id|False|System.Int64|True|False", "name|False|System.String|True|False"},
                          Rows(Controls(Of ListView)(myExplorer).Single()))
+            RightClickEmptySpace(myTree)
+            Assert.Null(myTree.ContextMenu)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LoginDialogCanBeDisposedAfterUse()
+        Using myWindow As New MainWindow()
+            myWindow.Show()
+            AnswerLogin(Of LoginDialog)(myLogin)
+            Dim myDialog As New LoginDialog(Nothing, Nothing, Nothing, Nothing, myWindow)
+            myDialog.Dispose()
+            Assert.True(myDialog.IsDisposed)
         End Using
     End Sub
 

@@ -87,6 +87,10 @@ Module Ui
         MenuItem(myTree.ContextMenu, myItem).PerformClick()
     End Sub
 
+    Public Sub RightClickEmptySpace(ByVal myTree As TreeView)
+        Raise(myTree, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, 2, myTree.ClientSize.Height - 2, 0))
+    End Sub
+
     Public Function Nodes(ByVal myRoot As TreeNode, ByVal myCategory As String) As List(Of TreeNode)
         Return myRoot.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = myCategory).Nodes.Cast(Of TreeNode).ToList()
     End Function
