@@ -70,14 +70,14 @@ Partial Public Class AccessExplorerForm
                 End If
                 ' These checks depend on the exact category labels set in buildTreeView; renaming
                 ' a label there stops its menu from appearing.
-                If myParentNode.Text.ToString() = "Tables" Then
+                If myParentNode.Text = "Tables" Then
                     ShowContextMenuForTable()
                     Me.treeView1.ContextMenu = contextMenu1
                 Else
-                    If myParentNode.Text.ToString() = "Stored Procs" Then
+                    If myParentNode.Text = "Stored Procs" Then
                         Me.treeView1.ContextMenu = contextMenu1
                     Else
-                        If myParentNode.Text.ToString() = "Views" Then
+                        If myParentNode.Text = "Views" Then
                             ShowContextMenuForTable()
                             Me.treeView1.ContextMenu = contextMenu1
                         Else
@@ -110,7 +110,7 @@ Partial Public Class AccessExplorerForm
     ''' </summary>
     Protected Sub OnPopupDetail(ByVal sender As Object, ByVal e As EventArgs)
         Dim sourceDataSet As New DataSet()
-        If treeView1.SelectedNode.Parent.Text.ToString() = "Views" Then
+        If treeView1.SelectedNode.Parent.Text = "Views" Then
             sourceDataSet = myViewsData
         Else
             sourceDataSet = myTableData
@@ -119,7 +119,7 @@ Partial Public Class AccessExplorerForm
         Dim i As Integer
         For Each myTable In sourceDataSet.Tables
             i = -1
-            i = String.CompareOrdinal(myTable.TableName, treeView1.SelectedNode.Text.ToString())
+            i = String.CompareOrdinal(myTable.TableName, treeView1.SelectedNode.Text)
             ' if the name is identical to the treeviewitem bound to the 
             ' mousebutton   
             If i = 0 Then
@@ -150,7 +150,7 @@ Partial Public Class AccessExplorerForm
                 For Each myColumn In myTable.Columns
                     myListItem(0) = myColumn.ColumnName
                     myListItem(1) = myColumn.AutoIncrement.ToString()
-                    myListItem(2) = myColumn.DataType.FullName.ToString()
+                    myListItem(2) = myColumn.DataType.FullName
                     myListItem(3) = myColumn.AllowDBNull.ToString()
                     myListItem(4) = myColumn.Unique.ToString()
 
@@ -202,7 +202,7 @@ Partial Public Class AccessExplorerForm
                 Dim myTableNode As TreeNode
                 For Each myTable In myTableData.Tables
                     myTableNode = New TreeNode()
-                    myTableNode.Text = myTable.TableName.ToString()
+                    myTableNode.Text = myTable.TableName
                     myTableArray.Add(myTableNode)
                 Next
                 Dim myTablesCount As Integer = myTableArray.Count

@@ -23,10 +23,10 @@ Public Class LoginDialog
 			txtDatabase.Text = ""
 			txtSQLServer.Text = ""
 		End If
-		userName = txtName.Text.ToString.Trim()
-		password = txtPassword.Text.ToString.Trim()
-		database = txtDatabase.Text.ToString.Trim()
-		SQLServer = txtSQLServer.Text.ToString.Trim()
+		userName = txtName.Text.Trim()
+		password = txtPassword.Text.Trim()
+		database = txtDatabase.Text.Trim()
+		SQLServer = txtSQLServer.Text.Trim()
 	End Sub
 	
 	Protected Sub cmdOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOK.Click

@@ -18,10 +18,10 @@ Partial Public Class LoginForm
         End If
         ' Runs only after ShowDialog returns, so the ByRef arguments receive the fields as trimmed
         ' at close.
-        userName = Me.txtName.Text.ToString.Trim
-        password = txtPassword.Text.ToString.Trim
-        database = txtDatabase.Text.ToString.Trim
-        SQLServer = txtSQLServer.Text.ToString.Trim
+        userName = Me.txtName.Text.Trim
+        password = txtPassword.Text.Trim
+        database = txtDatabase.Text.Trim
+        SQLServer = txtSQLServer.Text.Trim
 
     End Sub
 

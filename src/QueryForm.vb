@@ -102,7 +102,7 @@ Public Class QueryForm
         If myDatabase.Connect() Then
             myDataSet = Nothing
 
-            If myDatabase.ExecuteSQL(Me.richTextBox1.Text.ToString(), myDataSet, mySQLErrors) Then
+            If myDatabase.ExecuteSQL(Me.richTextBox1.Text, myDataSet, mySQLErrors) Then
                 Me.DisplayData(myDataSet)
 
             Else
@@ -169,7 +169,7 @@ Public Class QueryForm
                 For Each myDataColumn In myDataTable.Columns
 
                     myColumnHeader = New ColumnHeader
-                    myColumnHeader.Text = myDataColumn.ColumnName.ToString
+                    myColumnHeader.Text = myDataColumn.ColumnName
                     aryLvw(i).Columns.Add(myColumnHeader)
 
                 Next

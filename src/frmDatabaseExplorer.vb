@@ -61,13 +61,13 @@ Partial Public Class frmDatabaseExplorer
                         ' These labels must equal the category node texts made in buildTreeView.
                         ' Only children of a category get a menu; the root and category nodes fall
                         ' to the Else branches.
-                        If parentNode.Text.ToString() = "Tables" Then
+                        If parentNode.Text = "Tables" Then
                             ShowContextMenuForTable()
                             treeView1.ContextMenu = contextMenu1
-                        ElseIf parentNode.Text.ToString() = "Stored Procs" Then
+                        ElseIf parentNode.Text = "Stored Procs" Then
                             ShowContextMenuForStoredProcedure()
                             treeView1.ContextMenu = contextMenu1
-                        ElseIf parentNode.Text.ToString() = "Views" Then
+                        ElseIf parentNode.Text = "Views" Then
                             ' Views share the table menu; the handlers switch to the view data by
                             ' the parent label.
                             ShowContextMenuForTable()
@@ -121,7 +121,7 @@ Partial Public Class frmDatabaseExplorer
         Dim MyData As New DataSet()
         ' Only nodes under "Tables" or "Views" get this menu, so Parent is set here. "Views" reads
         ' the view data and anything else reads the table data.
-        If treeView1.SelectedNode.Parent.Text.ToString() = "Views" Then
+        If treeView1.SelectedNode.Parent.Text = "Views" Then
             MyData = myViewsData
         Else
             MyData = myTableData
@@ -133,7 +133,7 @@ Partial Public Class frmDatabaseExplorer
             ' Only the node's own result tables match, so a node named "Order" does not match the
             ' tables for "OrderItems". Each match clears the list, so the last matching table in the
             ' DataSet is the one left showing.
-            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text.ToString()), 0, -1)
+            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text), 0, -1)
             If Result >= 0 Then
                 ' One object yields several result tables in the DataSet, and the name of the
                 ' first column tells which kind this one is. The string must match the column name
@@ -149,7 +149,7 @@ Partial Public Class frmDatabaseExplorer
                     Dim MycolumnTitle As DataColumn
                     For Each MycolumnTitle In collColumn
                         Dim newHead As New ColumnHeader
-                        newHead.Text = MycolumnTitle.ColumnName.ToString()
+                        newHead.Text = MycolumnTitle.ColumnName
                         listView1.Columns.Add(newHead)
                     Next
 
@@ -180,7 +180,7 @@ Partial Public Class frmDatabaseExplorer
     Protected Sub OnPopupIdentity(ByVal sender As Object, ByVal e As System.EventArgs)
 
         Dim MyData As New DataSet()
-        If treeView1.SelectedNode.Parent.Text.ToString() = "Views" Then
+        If treeView1.SelectedNode.Parent.Text = "Views" Then
             MyData = myViewsData
         Else
             MyData = myTableData
@@ -189,7 +189,7 @@ Partial Public Class frmDatabaseExplorer
         Dim MyTable As DataTable
         For Each MyTable In MyData.Tables
             Result = -1
-            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text.ToString()), 0, -1)
+            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text), 0, -1)
             If Result >= 0 Then
                 If MyTable.Columns(0).ToString() = "Identity" Then
                     Dim collColumn As DataColumnCollection = MyTable.Columns
@@ -199,7 +199,7 @@ Partial Public Class frmDatabaseExplorer
                     Dim MycolumnTitle As DataColumn
                     For Each MycolumnTitle In collColumn
                         Dim newHead As New ColumnHeader
-                        newHead.Text = MycolumnTitle.ColumnName.ToString()
+                        newHead.Text = MycolumnTitle.ColumnName
                         listView1.Columns.Add(newHead)
                     Next
 
@@ -226,7 +226,7 @@ Partial Public Class frmDatabaseExplorer
     Protected Sub OnPopupFileGroups(ByVal sender As Object, ByVal e As System.EventArgs)
 
         Dim MyData As New DataSet()
-        If treeView1.SelectedNode.Parent.Text.ToString() = "Views" Then
+        If treeView1.SelectedNode.Parent.Text = "Views" Then
             MyData = myViewsData
         Else
             MyData = myTableData
@@ -235,7 +235,7 @@ Partial Public Class frmDatabaseExplorer
         Dim MyTable As DataTable
         For Each MyTable In MyData.Tables
             Result = -1
-            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text.ToString()), 0, -1)
+            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text), 0, -1)
             If Result >= 0 Then
                 If MyTable.Columns(0).ToString() = "Data_located_on_filegroup" Then
                     Dim collColumn As DataColumnCollection = MyTable.Columns
@@ -245,7 +245,7 @@ Partial Public Class frmDatabaseExplorer
                     Dim MycolumnTitle As DataColumn
                     For Each MycolumnTitle In collColumn
                         Dim newHead As New ColumnHeader
-                        newHead.Text = MycolumnTitle.ColumnName.ToString()
+                        newHead.Text = MycolumnTitle.ColumnName
                         listView1.Columns.Add(newHead)
                     Next
 
@@ -270,7 +270,7 @@ Partial Public Class frmDatabaseExplorer
     ''' </summary>
     Protected Sub OnPopupConstraints(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim MyData As New DataSet()
-        If treeView1.SelectedNode.Parent.Text.ToString() = "Views" Then
+        If treeView1.SelectedNode.Parent.Text = "Views" Then
             MyData = myViewsData
         Else
             MyData = myTableData
@@ -279,7 +279,7 @@ Partial Public Class frmDatabaseExplorer
         Dim MyTable As DataTable
         For Each MyTable In MyData.Tables
             Result = -1
-            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text.ToString()), 0, -1)
+            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text), 0, -1)
             If Result >= 0 Then
                 If MyTable.Columns(0).ToString() = "constraint_type" Then
                     Dim collColumn As DataColumnCollection = MyTable.Columns
@@ -289,7 +289,7 @@ Partial Public Class frmDatabaseExplorer
                     Dim MycolumnTitle As DataColumn
                     For Each MycolumnTitle In collColumn
                         Dim newHead As New ColumnHeader
-                        newHead.Text = MycolumnTitle.ColumnName.ToString()
+                        newHead.Text = MycolumnTitle.ColumnName
                         listView1.Columns.Add(newHead)
                     Next
                     Dim MyRow As DataRow
@@ -314,7 +314,7 @@ Partial Public Class frmDatabaseExplorer
     ''' </summary>
     Protected Sub OnPopupReferences(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim MyData As New DataSet()
-        If treeView1.SelectedNode.Parent.Text.ToString() = "Views" Then
+        If treeView1.SelectedNode.Parent.Text = "Views" Then
             MyData = myViewsData
         Else
             MyData = myTableData
@@ -323,7 +323,7 @@ Partial Public Class frmDatabaseExplorer
         Dim MyTable As DataTable
         For Each MyTable In MyData.Tables
             Result = -1
-            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text.ToString()), 0, -1)
+            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text), 0, -1)
             If Result >= 0 Then
                 If MyTable.Columns(0).ToString() = "Table is referenced by foreign key" Then
                     Dim collColumn As DataColumnCollection = MyTable.Columns
@@ -333,7 +333,7 @@ Partial Public Class frmDatabaseExplorer
                     Dim MycolumnTitle As DataColumn
                     For Each MycolumnTitle In collColumn
                         Dim newHead As New ColumnHeader
-                        newHead.Text = MycolumnTitle.ColumnName.ToString()
+                        newHead.Text = MycolumnTitle.ColumnName
                         listView1.Columns.Add(newHead)
                     Next
 
@@ -359,7 +359,7 @@ Partial Public Class frmDatabaseExplorer
     ''' </summary>
     Protected Sub OnPopupGUID(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim MyData As New DataSet()
-        If treeView1.SelectedNode.Parent.Text.ToString() = "Views" Then
+        If treeView1.SelectedNode.Parent.Text = "Views" Then
             MyData = myViewsData
         Else
             MyData = myTableData
@@ -368,7 +368,7 @@ Partial Public Class frmDatabaseExplorer
         Dim MyTable As DataTable
         For Each MyTable In MyData.Tables
             Result = -1
-            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text.ToString()), 0, -1)
+            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text), 0, -1)
             If Result >= 0 Then
                 If MyTable.Columns(0).ToString() = "RowGuidCol" Then
                     Dim collColumn As DataColumnCollection = MyTable.Columns
@@ -378,7 +378,7 @@ Partial Public Class frmDatabaseExplorer
                     Dim MycolumnTitle As DataColumn
                     For Each MycolumnTitle In collColumn
                         Dim newHead As New ColumnHeader
-                        newHead.Text = MycolumnTitle.ColumnName.ToString()
+                        newHead.Text = MycolumnTitle.ColumnName
                         listView1.Columns.Add(newHead)
                     Next
 
@@ -404,7 +404,7 @@ Partial Public Class frmDatabaseExplorer
     ''' </summary>
     Protected Sub OnPopupIndexes(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim MyData As New DataSet()
-        If treeView1.SelectedNode.Parent.Text.ToString() = "Views" Then
+        If treeView1.SelectedNode.Parent.Text = "Views" Then
             MyData = myViewsData
         Else
             MyData = myTableData
@@ -413,7 +413,7 @@ Partial Public Class frmDatabaseExplorer
         Dim MyTable As DataTable
         For Each MyTable In MyData.Tables
             Result = -1
-            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text.ToString()), 0, -1)
+            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text), 0, -1)
             If Result >= 0 Then
                 If MyTable.Columns(0).ToString() = "index_name" Then
                     Dim collColumn As DataColumnCollection = MyTable.Columns
@@ -423,7 +423,7 @@ Partial Public Class frmDatabaseExplorer
                     Dim MycolumnTitle As DataColumn
                     For Each MycolumnTitle In collColumn
                         Dim newHead As New ColumnHeader
-                        newHead.Text = MycolumnTitle.ColumnName.ToString()
+                        newHead.Text = MycolumnTitle.ColumnName
                         listView1.Columns.Add(newHead)
                     Next
 
@@ -507,7 +507,7 @@ Partial Public Class frmDatabaseExplorer
                         Dim childNode As New TreeNode()
                         ' The node text is the DataTable name, which the popup handlers later look
                         ' up with IsResultTableOf.
-                        childNode.Text = MyTable.TableName.ToString()
+                        childNode.Text = MyTable.TableName
                         ArrayOfNodes.Add(childNode)
                     End If
                 Next
@@ -528,7 +528,7 @@ Partial Public Class frmDatabaseExplorer
                 For Each MyTable In myViewsData.Tables
                     If MyTable.Columns(0).ToString() = "Name" Then
                         Dim childNode As New TreeNode()
-                        childNode.Text = MyTable.TableName.ToString()
+                        childNode.Text = MyTable.TableName
                         ArrayOfNodes.Add(childNode)
                     End If
                 Next
@@ -549,7 +549,7 @@ Partial Public Class frmDatabaseExplorer
                 For Each MyTable In myStoredProcData.Tables
                     If MyTable.Columns(0).ToString() = "Name" Then
                         Dim childNode As New TreeNode()
-                        childNode.Text = MyTable.TableName.ToString()
+                        childNode.Text = MyTable.TableName
                         ArrayOfNodes.Add(childNode)
                     End If
                 Next
@@ -587,7 +587,7 @@ Partial Public Class frmDatabaseExplorer
         Dim MyTable As DataTable
         For Each MyTable In myStoredProcData.Tables
             Result = -1
-            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text.ToString()), 0, -1)
+            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text), 0, -1)
             If Result >= 0 Then
                 If MyTable.Columns(0).ToString() = "Parameter_name" Then
                     Dim collColumn As DataColumnCollection = MyTable.Columns
@@ -597,7 +597,7 @@ Partial Public Class frmDatabaseExplorer
                     Dim MycolumnTitle As DataColumn
                     For Each MycolumnTitle In collColumn
                         Dim newHead As New ColumnHeader
-                        newHead.Text = MycolumnTitle.ColumnName.ToString()
+                        newHead.Text = MycolumnTitle.ColumnName
                         listView1.Columns.Add(newHead)
                     Next
 
