@@ -50,7 +50,6 @@ Partial Public Class AccessExplorerForm
             Case MouseButtons.Right
                 Dim mySelectedNode As TreeNode
                 Dim myParentNode As TreeNode
-                mySelectedNode = Nothing
 
                 mySelectedNode = treeView1.GetNodeAt(e.X, e.Y)
                 ' The selection must be set here because OnPopupDetail reads
@@ -109,20 +108,17 @@ Partial Public Class AccessExplorerForm
     ''' Any parent other than "Views" reads the table schemas filled by myDatabaseTables.
     ''' </summary>
     Protected Sub OnPopupDetail(ByVal sender As Object, ByVal e As EventArgs)
-        Dim sourceDataSet As New DataSet()
+        Dim sourceDataSet As DataSet
         If treeView1.SelectedNode.Parent.Text = "Views" Then
             sourceDataSet = myViewsData
         Else
             sourceDataSet = myTableData
         End If
         Dim myTable As DataTable
-        Dim i As Integer
         For Each myTable In sourceDataSet.Tables
-            i = -1
-            i = String.CompareOrdinal(myTable.TableName, treeView1.SelectedNode.Text)
             ' if the name is identical to the treeviewitem bound to the 
             ' mousebutton   
-            If i = 0 Then
+            If String.CompareOrdinal(myTable.TableName, treeView1.SelectedNode.Text) = 0 Then
             ' Bind the properties of the table to the listview
                 listView1.Clear()
                 listView1.View = View.Details
@@ -420,7 +416,6 @@ Public Class CAccessDatabase
                     ' The names are read in full and the reader is closed before any Fill, since
                     ' Fill needs the connection while no other reader is open.
                     Do While myDataReader.Read() <> False
-                        myTableName = ""
                         myTableName = CType(myDataReader.GetValue(0), String)
                         myTables.Add(myTableName)
                     Loop

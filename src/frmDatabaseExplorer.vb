@@ -118,7 +118,7 @@ Partial Public Class frmDatabaseExplorer
     ''' </summary>
     Protected Sub OnPopupDetail(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        Dim MyData As New DataSet()
+        Dim MyData As DataSet
         ' Only nodes under "Tables" or "Views" get this menu, so Parent is set here. "Views" reads
         ' the view data and anything else reads the table data.
         If treeView1.SelectedNode.Parent.Text = "Views" Then
@@ -126,15 +126,12 @@ Partial Public Class frmDatabaseExplorer
         Else
             MyData = myTableData
         End If
-        Dim Result As Integer
         Dim MyTable As DataTable
         For Each MyTable In MyData.Tables
-            Result = -1
             ' Only the node's own result tables match, so a node named "Order" does not match the
             ' tables for "OrderItems". Each match clears the list, so the last matching table in the
             ' DataSet is the one left showing.
-            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text), 0, -1)
-            If Result >= 0 Then
+            If IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text) Then
                 ' One object yields several result tables in the DataSet, and the name of the
                 ' first column tells which kind this one is. The string must match the column name
                 ' the fill produces exactly.
@@ -179,18 +176,15 @@ Partial Public Class frmDatabaseExplorer
     ''' </summary>
     Protected Sub OnPopupIdentity(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        Dim MyData As New DataSet()
+        Dim MyData As DataSet
         If treeView1.SelectedNode.Parent.Text = "Views" Then
             MyData = myViewsData
         Else
             MyData = myTableData
         End If
-        Dim Result As Integer
         Dim MyTable As DataTable
         For Each MyTable In MyData.Tables
-            Result = -1
-            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text), 0, -1)
-            If Result >= 0 Then
+            If IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text) Then
                 If MyTable.Columns(0).ToString() = "Identity" Then
                     Dim collColumn As DataColumnCollection = MyTable.Columns
                     Dim collRow As DataRowCollection = MyTable.Rows
@@ -225,18 +219,15 @@ Partial Public Class frmDatabaseExplorer
     ''' </summary>
     Protected Sub OnPopupFileGroups(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        Dim MyData As New DataSet()
+        Dim MyData As DataSet
         If treeView1.SelectedNode.Parent.Text = "Views" Then
             MyData = myViewsData
         Else
             MyData = myTableData
         End If
-        Dim Result As Integer
         Dim MyTable As DataTable
         For Each MyTable In MyData.Tables
-            Result = -1
-            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text), 0, -1)
-            If Result >= 0 Then
+            If IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text) Then
                 If MyTable.Columns(0).ToString() = "Data_located_on_filegroup" Then
                     Dim collColumn As DataColumnCollection = MyTable.Columns
                     Dim collRow As DataRowCollection = MyTable.Rows
@@ -269,18 +260,15 @@ Partial Public Class frmDatabaseExplorer
     ''' Same lookup as OnPopupDetail, for the result table whose first column is "constraint_type".
     ''' </summary>
     Protected Sub OnPopupConstraints(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim MyData As New DataSet()
+        Dim MyData As DataSet
         If treeView1.SelectedNode.Parent.Text = "Views" Then
             MyData = myViewsData
         Else
             MyData = myTableData
         End If
-        Dim Result As Integer
         Dim MyTable As DataTable
         For Each MyTable In MyData.Tables
-            Result = -1
-            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text), 0, -1)
-            If Result >= 0 Then
+            If IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text) Then
                 If MyTable.Columns(0).ToString() = "constraint_type" Then
                     Dim collColumn As DataColumnCollection = MyTable.Columns
                     Dim collRow As DataRowCollection = MyTable.Rows
@@ -313,18 +301,15 @@ Partial Public Class frmDatabaseExplorer
     ''' referenced by foreign key".
     ''' </summary>
     Protected Sub OnPopupReferences(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim MyData As New DataSet()
+        Dim MyData As DataSet
         If treeView1.SelectedNode.Parent.Text = "Views" Then
             MyData = myViewsData
         Else
             MyData = myTableData
         End If
-        Dim Result As Integer
         Dim MyTable As DataTable
         For Each MyTable In MyData.Tables
-            Result = -1
-            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text), 0, -1)
-            If Result >= 0 Then
+            If IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text) Then
                 If MyTable.Columns(0).ToString() = "Table is referenced by foreign key" Then
                     Dim collColumn As DataColumnCollection = MyTable.Columns
                     Dim collRow As DataRowCollection = MyTable.Rows
@@ -358,18 +343,15 @@ Partial Public Class frmDatabaseExplorer
     ''' Same lookup as OnPopupDetail, for the result table whose first column is "RowGuidCol".
     ''' </summary>
     Protected Sub OnPopupGUID(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim MyData As New DataSet()
+        Dim MyData As DataSet
         If treeView1.SelectedNode.Parent.Text = "Views" Then
             MyData = myViewsData
         Else
             MyData = myTableData
         End If
-        Dim Result As Integer
         Dim MyTable As DataTable
         For Each MyTable In MyData.Tables
-            Result = -1
-            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text), 0, -1)
-            If Result >= 0 Then
+            If IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text) Then
                 If MyTable.Columns(0).ToString() = "RowGuidCol" Then
                     Dim collColumn As DataColumnCollection = MyTable.Columns
                     Dim collRow As DataRowCollection = MyTable.Rows
@@ -403,18 +385,15 @@ Partial Public Class frmDatabaseExplorer
     ''' Same lookup as OnPopupDetail, for the result table whose first column is "index_name".
     ''' </summary>
     Protected Sub OnPopupIndexes(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim MyData As New DataSet()
+        Dim MyData As DataSet
         If treeView1.SelectedNode.Parent.Text = "Views" Then
             MyData = myViewsData
         Else
             MyData = myTableData
         End If
-        Dim Result As Integer
         Dim MyTable As DataTable
         For Each MyTable In MyData.Tables
-            Result = -1
-            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text), 0, -1)
-            If Result >= 0 Then
+            If IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text) Then
                 If MyTable.Columns(0).ToString() = "index_name" Then
                     Dim collColumn As DataColumnCollection = MyTable.Columns
                     Dim collRow As DataRowCollection = MyTable.Rows
@@ -583,12 +562,9 @@ Partial Public Class frmDatabaseExplorer
     Protected Sub OnPopupParameters(ByVal sender As Object, ByVal e As System.EventArgs)
 
 
-        Dim Result As Integer
         Dim MyTable As DataTable
         For Each MyTable In myStoredProcData.Tables
-            Result = -1
-            Result = If(IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text), 0, -1)
-            If Result >= 0 Then
+            If IsResultTableOf(MyTable.TableName, treeView1.SelectedNode.Text) Then
                 If MyTable.Columns(0).ToString() = "Parameter_name" Then
                     Dim collColumn As DataColumnCollection = MyTable.Columns
                     Dim collRow As DataRowCollection = MyTable.Rows
