@@ -5,7 +5,7 @@ Partial Public Class AccessExplorerForm
     Private userName As String
     Private password As String
     Private database As String
-    Private SQLServer As String
+    Private systemDatabase As String
     Private m_sConnectString As String
     Private myTableData As New DataSet()
     Private myViewsData As New DataSet()
@@ -14,7 +14,7 @@ Partial Public Class AccessExplorerForm
     Public Sub New()
         MyBase.New()
     End Sub
-    Public Sub New(ByRef userName As String, ByRef password As String, ByRef database As String, ByRef sqlServer As String)
+    Public Sub New(ByRef userName As String, ByRef password As String, ByRef database As String, ByRef systemDatabase As String)
         MyBase.New()
         AccessExplorer = Me
 
@@ -22,7 +22,7 @@ Partial Public Class AccessExplorerForm
         Me.userName = userName
         Me.password = password
         Me.database = database
-        Me.SQLServer = sqlServer
+        Me.systemDatabase = systemDatabase
 
         AddHandler Me.Closing, AddressOf Me.AccessExplorer_OnClosing
     End Sub
@@ -171,13 +171,13 @@ Partial Public Class AccessExplorerForm
         Dim myFlag As Boolean = False
         Dim myDataBase As New CAccessDatabase()
 
-        ' SQLServer is placed in "Jet OLEDB:System database", the workgroup information file Jet
-        ' uses to check the user name and password.
+        ' The system database is the workgroup information file that Jet uses to check the user name
+        ' and password.
         ' The builder quotes a value that holds a semicolon or a quote, so it stays one value.
         Dim myParameters As New System.Data.Common.DbConnectionStringBuilder()
         myParameters("Provider") = "Microsoft.Jet.OLEDB.4.0"
         myParameters("Data Source") = database
-        myParameters("Jet OLEDB:System database") = SQLServer
+        myParameters("Jet OLEDB:System database") = systemDatabase
         myParameters("User ID") = userName
         myParameters("Password") = password
         Dim myConnectString As String = myParameters.ConnectionString

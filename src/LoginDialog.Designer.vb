@@ -18,7 +18,7 @@ Partial Class LoginDialog
 	Private WithEvents button2 As System.Windows.Forms.Button
 	Private WithEvents txtPassword As System.Windows.Forms.TextBox
 	Private WithEvents txtDatabase As System.Windows.Forms.TextBox
-	Private WithEvents txtSQLServer As System.Windows.Forms.TextBox
+	Private WithEvents txtSystemDatabase As System.Windows.Forms.TextBox
 	Private WithEvents label1 As System.Windows.Forms.Label
 	Private WithEvents label2 As System.Windows.Forms.Label
 	Private WithEvents label3 As System.Windows.Forms.Label
@@ -32,7 +32,7 @@ Partial Class LoginDialog
 		Me.label4 = New System.Windows.Forms.Label
 		Me.label1 = New System.Windows.Forms.Label
 		Me.label2 = New System.Windows.Forms.Label
-		Me.txtSQLServer = New System.Windows.Forms.TextBox
+		Me.txtSystemDatabase = New System.Windows.Forms.TextBox
 		Me.button1 = New System.Windows.Forms.Button
 		Me.button2 = New System.Windows.Forms.Button
 		Me.cmdCancel = New System.Windows.Forms.Button
@@ -81,13 +81,13 @@ Partial Class LoginDialog
 		Me.label2.TabIndex = 7
 		Me.label2.Text = "Password"
 		'
-		'txtSQLServer
+		'txtSystemDatabase
 		'
-		Me.txtSQLServer.Location = New System.Drawing.Point(112, 80)
-		Me.txtSQLServer.Name = "txtSQLServer"
-		Me.txtSQLServer.Size = New System.Drawing.Size(152, 20)
-		Me.txtSQLServer.TabIndex = 5
-		Me.txtSQLServer.Text = ""
+		Me.txtSystemDatabase.Location = New System.Drawing.Point(112, 80)
+		Me.txtSystemDatabase.Name = "txtSystemDatabase"
+		Me.txtSystemDatabase.Size = New System.Drawing.Size(152, 20)
+		Me.txtSystemDatabase.TabIndex = 5
+		Me.txtSystemDatabase.Text = ""
 		'
 		'button1
 		'
@@ -143,7 +143,7 @@ Partial Class LoginDialog
 		Me.AutoScale = False
 		Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
 		Me.ClientSize = New System.Drawing.Size(314, 143)
-		Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.button2, Me.button1, Me.label4, Me.label3, Me.label2, Me.label1, Me.txtSQLServer, Me.txtDatabase, Me.txtPassword, Me.txtName, Me.cmdCancel, Me.cmdOK})
+		Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.button2, Me.button1, Me.label4, Me.label3, Me.label2, Me.label1, Me.txtSystemDatabase, Me.txtDatabase, Me.txtPassword, Me.txtName, Me.cmdCancel, Me.cmdOK})
 		Me.MaximizeBox = False
 		Me.MinimizeBox = False
 		Me.Name = "LoginAccess"

@@ -9,7 +9,7 @@ Public Class LoginDialog
 	
 	Private WithEvents LoginAccess As System.Windows.Forms.Form = Me
 	
-	Public Sub New(ByRef userName As String, ByRef password As String, ByRef database As String, ByRef SQLServer As String, ByRef frmMain As Form)
+	Public Sub New(ByRef userName As String, ByRef password As String, ByRef database As String, ByRef systemDatabase As String, ByRef frmMain As Form)
 		MyBase.New()
 		
 		'This call is required by the Windows Form Designer.
@@ -21,26 +21,26 @@ Public Class LoginDialog
 			txtName.Text = ""
 			txtPassword.Text = ""
 			txtDatabase.Text = ""
-			txtSQLServer.Text = ""
+			txtSystemDatabase.Text = ""
 		End If
 		userName = txtName.Text.Trim()
 		password = txtPassword.Text.Trim()
 		database = txtDatabase.Text.Trim()
-		SQLServer = txtSQLServer.Text.Trim()
+		systemDatabase = txtSystemDatabase.Text.Trim()
 	End Sub
 	
 	Protected Sub cmdOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOK.Click
 		Dim userName As String = txtName.Text
 		Dim password As String = txtPassword.Text
 		Dim database As String = txtDatabase.Text
-		Dim sqlServer As String = txtSQLServer.Text
+		Dim systemDatabase As String = txtSystemDatabase.Text
 		userName = userName.Trim()
 		password = password.Trim()
 		database = database.Trim()
-		sqlServer = sqlServer.Trim()
+		systemDatabase = systemDatabase.Trim()
 		
 		' The password may be blank. User name, database and system database are required.
-		If userName.Length <> 0 And database.Length <> 0 And sqlServer.Length <> 0 Then
+		If userName.Length <> 0 And database.Length <> 0 And systemDatabase.Length <> 0 Then
 			' Closes the dialog with OK as its result.
 			Me.DialogResult = DialogResult.OK
 		Else 
@@ -53,7 +53,7 @@ Public Class LoginDialog
 		txtName.Text = ""
 		txtPassword.Text = ""
 		txtDatabase.Text = ""
-		txtSQLServer.Text = ""
+		txtSystemDatabase.Text = ""
 		Me.Close()
 	End Sub
 	
@@ -86,7 +86,6 @@ Public Class LoginDialog
 			Case DialogResult.Cancel
 				sName = ""
 		End Select
-		' The .mdw path reaches the caller through the SQLServer argument.
-		txtSQLServer.Text = sName.Trim
+		txtSystemDatabase.Text = sName.Trim
 	End Sub
 End Class

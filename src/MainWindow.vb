@@ -151,18 +151,18 @@ Public Class MainWindow
 	
 	Private Sub LoginAccess()
 		Dim frmLogin As LoginDialog
-		Dim database, password, sqlServer As String
+		Dim database, password, systemDatabase As String
 		Dim userName As String = Nothing
 		password = Nothing
 		database = Nothing
-		sqlServer = Nothing
+		systemDatabase = Nothing
 		Dim explorer As AccessExplorerForm
-		frmLogin = New LoginDialog(userName, password, database, sqlServer, Me)
+		frmLogin = New LoginDialog(userName, password, database, systemDatabase, Me)
 		' LoginDialog always assigns all four strings, and Cancel leaves them empty, which skips
 		' the login. The fourth string holds the .mdw system database path.
-		If userName.Length <> 0 And database.Length <> 0 And sqlServer.Length <> 0 Then
+		If userName.Length <> 0 And database.Length <> 0 And systemDatabase.Length <> 0 Then
 			MenuItem2.Enabled = True
-			explorer = New AccessExplorerForm(userName, password, database, sqlServer)
+			explorer = New AccessExplorerForm(userName, password, database, systemDatabase)
 			If explorer.buildTreeView() Then
 				MainMenu1.MenuItems(1).Enabled = True
 				MenuItem2.Enabled = False
