@@ -88,7 +88,7 @@ Public Class CDatabase
     '----get database tables
     Public Function myDatabaseTables(ByRef myTableDataSet As DataSet) As Boolean
         '----result table
-        Dim DT As New DataSet
+        Dim DS As New DataSet
         Dim bSuccess As Boolean = False
 
         Try
@@ -107,11 +107,9 @@ Public Class CDatabase
                     '----fill a arraylist with tablenames
                     Dim alTableList As ArrayList
                     alTableList = New ArrayList
-                    Dim strPCNAME As String = ""
                     While myTablesReader.Read
                         ' get data
-                        strPCNAME = CStr(myTablesReader.GetValue(0))
-                        alTableList.Add(strPCNAME)
+                        alTableList.Add(CStr(myTablesReader.GetValue(0)))
                     End While
                     ' The list reader is closed before the sp_help commands run, so the connection
                     ' has no open reader while they execute.
@@ -125,21 +123,21 @@ Public Class CDatabase
                     alTableList.CopyTo(tables)
 
                     For i As Integer = 0 To tnum - 1
-                        Dim PCNAME As String = tables(i)
+                        Dim strObjectName As String = tables(i)
 
                         ' Doubling "]" keeps a name inside its brackets: a]b becomes [a]]b].
-                        mySQL = "sp_help [" + PCNAME.Replace("]", "]]") + "]"
+                        mySQL = "sp_help [" + strObjectName.Replace("]", "]]") + "]"
                         Dim mySQLCommand As New OleDb.OleDbCommand(mySQL, myConnection)
                         Dim myDataAdapter As New OleDb.OleDbDataAdapter(mySQLCommand)
-                        ' sp_help returns several result sets. Fill names the tables PCNAME,
-                        ' PCNAME1, PCNAME2 and so on, so one object gives several DataTables.
-                        myDataAdapter.Fill(DT, PCNAME)
+                        ' sp_help returns several result sets. Fill names the tables strObjectName,
+                        ' then with 1, 2 and so on added, so one object gives several DataTables.
+                        myDataAdapter.Fill(DS, strObjectName)
 
                     Next
                 End If
 
                 '----pass back the dataset
-                myTableDataSet = DT
+                myTableDataSet = DS
                 ' This is also reached when the list query failed. The caller then gets False with
                 ' an empty DataSet.
                 bSuccess = bRet
@@ -150,7 +148,7 @@ Public Class CDatabase
         End Try
 
         '----pass back the dataset values even if it was changed by error
-        myTableDataSet = DT
+        myTableDataSet = DS
         myDatabaseTables = bSuccess
 
     End Function
@@ -188,7 +186,7 @@ Public Class CDatabase
     '----get database storedprocs
     Public Function myDatabaseStoredProcs(ByRef myTableDataSet As DataSet) As Boolean
         '----result table
-        Dim DT As New DataSet
+        Dim DS As New DataSet
         Dim bSuccess As Boolean = False
 
         Try
@@ -207,11 +205,9 @@ Public Class CDatabase
                     '----fill a arraylist with storedproc names
                     Dim alTableList As ArrayList
                     alTableList = New ArrayList
-                    Dim strPCNAME As String = ""
                     While myTablesReader.Read
                         ' get data
-                        strPCNAME = CStr(myTablesReader.GetValue(0))
-                        alTableList.Add(strPCNAME)
+                        alTableList.Add(CStr(myTablesReader.GetValue(0)))
                     End While
                     myTablesReader.Close()
 
@@ -221,18 +217,18 @@ Public Class CDatabase
                     alTableList.CopyTo(tables)
 
                     For i As Integer = 0 To tnum - 1
-                        Dim PCNAME As String = tables(i)
+                        Dim strObjectName As String = tables(i)
 
-                        mySQL = "sp_help [" + PCNAME.Replace("]", "]]") + "]"
+                        mySQL = "sp_help [" + strObjectName.Replace("]", "]]") + "]"
                         Dim mySQLCommand As New OleDb.OleDbCommand(mySQL, myConnection)
                         Dim myDataAdapter As New OleDb.OleDbDataAdapter(mySQLCommand)
-                        myDataAdapter.Fill(DT, PCNAME)
+                        myDataAdapter.Fill(DS, strObjectName)
 
                     Next
                 End If
 
                 '----pass back the dataset
-                myTableDataSet = DT
+                myTableDataSet = DS
                 bSuccess = bRet
 
             End If
@@ -241,7 +237,7 @@ Public Class CDatabase
         End Try
 
         '----pass back the dataset values even if it was changed by error
-        myTableDataSet = DT
+        myTableDataSet = DS
         myDatabaseStoredProcs = bSuccess
 
     End Function
@@ -278,7 +274,7 @@ Public Class CDatabase
     '----get database views
     Public Function myDatabaseView(ByRef myTableDataSet As DataSet) As Boolean
         '----result table
-        Dim DT As New DataSet
+        Dim DS As New DataSet
         Dim bSuccess As Boolean = False
 
         Try
@@ -296,11 +292,9 @@ Public Class CDatabase
 
                     Dim alViewList As ArrayList
                     alViewList = New ArrayList
-                    Dim strPCNAME As String = ""
                     While myViewReader.Read
                         ' get data
-                        strPCNAME = CStr(myViewReader.GetValue(0))
-                        alViewList.Add(strPCNAME)
+                        alViewList.Add(CStr(myViewReader.GetValue(0)))
                     End While
                     myViewReader.Close()
 
@@ -310,18 +304,18 @@ Public Class CDatabase
                     alViewList.CopyTo(tables)
 
                     For i As Integer = 0 To tnum - 1
-                        Dim PCNAME As String = tables(i)
+                        Dim strObjectName As String = tables(i)
 
-                        mySQL = "sp_help [" + PCNAME.Replace("]", "]]") + "]"
+                        mySQL = "sp_help [" + strObjectName.Replace("]", "]]") + "]"
                         Dim mySQLCommand As New OleDb.OleDbCommand(mySQL, myConnection)
                         Dim myDataAdapter As New OleDb.OleDbDataAdapter(mySQLCommand)
-                        myDataAdapter.Fill(DT, PCNAME)
+                        myDataAdapter.Fill(DS, strObjectName)
 
                     Next
                 End If
 
                 '----pass back the dataset
-                myTableDataSet = DT
+                myTableDataSet = DS
                 bSuccess = bRet
 
             End If
@@ -330,7 +324,7 @@ Public Class CDatabase
         End Try
 
         '----pass back the dataset values even if it was changed by error
-        myTableDataSet = DT
+        myTableDataSet = DS
         myDatabaseView = bSuccess
 
     End Function
@@ -344,7 +338,7 @@ Public Class CDatabase
     '----execute an external sql - execute a sql
     Public Function ExecuteSQL(ByRef mySQL As String, ByRef myDataSet As DataSet, ByRef mySQLError As String) As Boolean
 
-        Dim DT As New DataSet
+        Dim DS As New DataSet
         Dim strErrorMsg As String = Nothing
         Dim bSuccess As Boolean = False
 
@@ -356,12 +350,12 @@ Public Class CDatabase
                 '----create sql command
                 Dim myTableCommand As New OleDb.OleDbCommand(mySQL, myConnection)
                 ' The user's text runs as given. Several result sets fill temp, temp1 and so on. A
-                ' statement that returns no rows leaves DT with no tables but still counts as
+                ' statement that returns no rows leaves DS with no tables but still counts as
                 ' success.
                 Dim myTableAdapter As New OleDb.OleDbDataAdapter(myTableCommand)
 
                 '----fill
-                myTableAdapter.Fill(DT, "temp")
+                myTableAdapter.Fill(DS, "temp")
                 bSuccess = True
             Else
                 '----set the error msg
@@ -383,7 +377,7 @@ Public Class CDatabase
             '----set the error message
             mySQLError = strErrorMsg
             ' The partly filled DataSet is returned even when Fill failed partway.
-            myDataSet = DT
+            myDataSet = DS
         End Try
 
         ExecuteSQL = bSuccess
