@@ -187,7 +187,7 @@ Partial Public Class AccessExplorerForm
         myFlag = myDataBase.Connect()
 
         If myFlag Then
-            Dim myDatabaseMenuItem = New TreeNode(database)
+            Dim myDatabaseTreeNode = New TreeNode(database)
 
             Dim myTableReturnFlag As Boolean = False
             myTableReturnFlag = myDataBase.myDatabaseTables(myTableData)
@@ -207,7 +207,7 @@ Partial Public Class AccessExplorerForm
                 Dim myTableNodeArray(myTablesCount - 1) As TreeNode
                 myTableArray.CopyTo(myTableNodeArray)
                 Dim myTablesTreeNode = New TreeNode("Tables", myTableNodeArray)
-                myDatabaseMenuItem.Nodes.Add(myTablesTreeNode)
+                myDatabaseTreeNode.Nodes.Add(myTablesTreeNode)
             End If
 
             Dim myDataReader As System.Data.OleDb.OleDbDataReader = Nothing
@@ -232,7 +232,7 @@ Partial Public Class AccessExplorerForm
                 Dim myQueryNodeArray(myQueryCount - 1) As TreeNode
                 myQueryArray.CopyTo(myQueryNodeArray)
                 Dim myQueryTreeNode = New TreeNode("Queries", myQueryNodeArray)
-                myDatabaseMenuItem.Nodes.Add(myQueryTreeNode)
+                myDatabaseTreeNode.Nodes.Add(myQueryTreeNode)
             End If
 
             Dim myFormsFlag As Boolean = False
@@ -250,7 +250,7 @@ Partial Public Class AccessExplorerForm
                 Dim myFormsNodeArray(myFormCount - 1) As TreeNode
                 myFormArray.CopyTo(myFormsNodeArray)
                 Dim myFormsTreeNode = New TreeNode("Forms", myFormsNodeArray)
-                myDatabaseMenuItem.Nodes.Add(myFormsTreeNode)
+                myDatabaseTreeNode.Nodes.Add(myFormsTreeNode)
             End If
 
             Dim myReportsFlag As Boolean = False
@@ -267,7 +267,7 @@ Partial Public Class AccessExplorerForm
                 Dim myReportsNodeArray(myReportCount - 1) As TreeNode
                 myReportArray.CopyTo(myReportsNodeArray)
                 Dim myReportsTreeNode = New TreeNode("Reports", myReportsNodeArray)
-                myDatabaseMenuItem.Nodes.Add(myReportsTreeNode)
+                myDatabaseTreeNode.Nodes.Add(myReportsTreeNode)
             End If
 
             Dim myMacrosFlag As Boolean = False
@@ -284,7 +284,7 @@ Partial Public Class AccessExplorerForm
                 Dim myMacrosNodeArray(myMacroCount - 1) As TreeNode
                 myMacroArray.CopyTo(myMacrosNodeArray)
                 Dim myMacrosTreeNode = New TreeNode("Macros", myMacrosNodeArray)
-                myDatabaseMenuItem.Nodes.Add(myMacrosTreeNode)
+                myDatabaseTreeNode.Nodes.Add(myMacrosTreeNode)
             End If
 
             Dim myModulesFlag As Boolean = False
@@ -302,12 +302,12 @@ Partial Public Class AccessExplorerForm
                 Dim myModulesNodeArray(myModuleCount - 1) As TreeNode
                 myModuleArray.CopyTo(myModulesNodeArray)
                 Dim myModulesTreeNode = New TreeNode("Modules", myModulesNodeArray)
-                myDatabaseMenuItem.Nodes.Add(myModulesTreeNode)
+                myDatabaseTreeNode.Nodes.Add(myModulesTreeNode)
             End If
 
             ' The tree and the table schemas are read, so the connection is no longer needed.
             myDataBase.Close()
-            treeView1.Nodes.Add(myDatabaseMenuItem)
+            treeView1.Nodes.Add(myDatabaseTreeNode)
         Else
             MessageBox.Show(Me, "Error in the connection Parameters, retry.")
         End If
@@ -362,8 +362,8 @@ Public Class CAccessDatabase
         Dim myFlag As Boolean = False
         Try
             Dim myGrantSQL As String = "GRANT SELECT ON TABLE MSysObjects TO Admin"
-            Dim odbCmdInsert As New OleDb.OleDbCommand(myGrantSQL, myConnection)
-            odbCmdInsert.ExecuteNonQuery()
+            Dim myGrantCmd As New OleDb.OleDbCommand(myGrantSQL, myConnection)
+            myGrantCmd.ExecuteNonQuery()
             myFlag = True
 
         Catch e As OleDb.OleDbException
@@ -412,12 +412,10 @@ Public Class CAccessDatabase
                 myReturnFlag = GetTables(myDataReader)
                 If myReturnFlag Then
                     Dim myTables As ArrayList = New ArrayList()
-                    Dim myTableName As String
                     ' The names are read in full and the reader is closed before any Fill, since
                     ' Fill needs the connection while no other reader is open.
                     Do While myDataReader.Read() <> False
-                        myTableName = CType(myDataReader.GetValue(0), String)
-                        myTables.Add(myTableName)
+                        myTables.Add(CType(myDataReader.GetValue(0), String))
                     Loop
                     myDataReader.Close()
                     Dim myCount As Integer = myTables.Count
@@ -425,19 +423,19 @@ Public Class CAccessDatabase
                     myTables.CopyTo(myTableDataArray)
                     ' Create a DataSet with the Tablestructures.
                     Dim i As Integer
-                    Dim myTableName2 As String
+                    Dim myTableName As String
 
                     For i = 0 To myCount - 1
-                        myTableName2 = myTableDataArray(i)
+                        myTableName = myTableDataArray(i)
                         ' "WHERE False" returns no rows, so Fill builds only the column schema:
                         ' one empty DataTable per source table, named after it. The brackets let
                         ' names containing spaces pass through.
-                        mySQL = "SELECT * FROM [" & myTableName2 & "] WHERE False"
+                        mySQL = "SELECT * FROM [" & myTableName & "] WHERE False"
                         Dim myOleDbCmd = New OleDb.OleDbCommand(mySQL, myConnection)
                         Dim myDbAdapter = New OleDb.OleDbDataAdapter(myOleDbCmd)
                         ' The DataTable name equals the source table name, which buildTreeView
                         ' uses as node text and OnPopupDetail matches against.
-                        myDbAdapter.Fill(myDataSet, myTableName2)
+                        myDbAdapter.Fill(myDataSet, myTableName)
                     Next
 
                 End If
