@@ -1,7 +1,7 @@
 Public Class QueryForm
 
     Dim m_sConnectionString As String
-    Dim m_sConnecionStringAccess As String
+    Dim m_sConnectionStringAccess As String
     Dim m_myChoice As DatabaseChoice
     Public Property myChoice() As DatabaseChoice
         Get
@@ -19,7 +19,7 @@ Public Class QueryForm
 
     Public WriteOnly Property ConnectAccess() As String
         Set(ByVal Value As String)
-            m_sConnecionStringAccess = Value
+            m_sConnectionStringAccess = Value
         End Set
     End Property
     ''' <summary>
@@ -56,39 +56,39 @@ Public Class QueryForm
 
     Protected Sub button1_Click(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        Dim ConnctionString As String
+        Dim myConnectionString As String
         ' With Both, only the exact combo text "Access" picks the Access string; any other text,
         ' including no selection, uses the SQL Server string.
         If m_myChoice = DatabaseChoice.Both Then
             If cmbDatabase.Text = "Access" Then
-                ConnctionString = m_sConnecionStringAccess
+                myConnectionString = m_sConnectionStringAccess
             Else
-                ConnctionString = m_sConnectionString
+                myConnectionString = m_sConnectionString
             End If
         ElseIf m_myChoice = DatabaseChoice.AccessDatbase Then
-            ConnctionString = m_sConnecionStringAccess
+            myConnectionString = m_sConnectionStringAccess
         Else
-            ConnctionString = m_sConnectionString
+            myConnectionString = m_sConnectionString
         End If
-        Execute(ConnctionString)
+        Execute(myConnectionString)
 
     End Sub
     Protected Sub richTextBox1_OnKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         If e.Control AndAlso e.KeyCode = Keys.E Then
-            Dim ConnctionString As String
+            Dim myConnectionString As String
             If m_myChoice = DatabaseChoice.Both Then
                 If cmbDatabase.Text = "Access" Then
-                    ConnctionString = m_sConnecionStringAccess
+                    myConnectionString = m_sConnectionStringAccess
                 Else
-                    ConnctionString = m_sConnectionString
+                    myConnectionString = m_sConnectionString
                 End If
             ElseIf m_myChoice = DatabaseChoice.AccessDatbase Then
-                ConnctionString = m_sConnecionStringAccess
+                myConnectionString = m_sConnectionStringAccess
             Else
-                ConnctionString = m_sConnectionString
+                myConnectionString = m_sConnectionString
             End If
 
-            Execute(ConnctionString)
+            Execute(myConnectionString)
             ' Marks the keystroke as handled so the rich text box does not also process Ctrl+E.
             e.Handled = True
         End If
@@ -193,7 +193,7 @@ Public Class QueryForm
             MessageBox.Show(Me, "Error in Displaying Result", "Display Error", MessageBoxButtons.OK)
         End Try
     End Sub
-    Private Sub DisplayData(ByRef mySQLErro As String)
+    Private Sub DisplayData(ByRef mySQLError As String)
         Dim Tablecount As Integer
 
         Tablecount = TabControl1.TabCount
@@ -212,7 +212,7 @@ Public Class QueryForm
         myColumnHeader.Text = "SQL Query returns Error"
 
         ListView1.Columns.Add(myColumnHeader)
-        ListView1.Items.Add(mySQLErro)
+        ListView1.Items.Add(mySQLError)
 
 
     End Sub
